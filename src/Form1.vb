@@ -39,10 +39,14 @@ Public Class Form1
         Dim Алгоритм As Шифрование = Шифр()
         'Шифровать_этот_файл пишет зашифрованный файл в текущую папку
         Directory.SetCurrentDirectory(Папка_хранилища())
-        For Each Имя As String In ListBox1.SelectedItems
-            Dim Ответ As String = Алгоритм.Шифровать_этот_файл(Имя)
-            If Ответ <> "" Then MsgBox(Ответ)
-        Next
+        Try
+            For Each Имя As String In ListBox1.SelectedItems
+                Dim Ответ As String = Алгоритм.Шифровать_этот_файл(Имя)
+                If Ответ <> "" Then MsgBox(Ответ)
+            Next
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
         Button1_Click(sender, e)
     End Sub
 

@@ -103,7 +103,13 @@ Public Class Шифрование
         Dim Чтение_файла As Long
         Dim Длина_файла As Long
         Dim Поток_чтения As New FileStream(в_файл, FileMode.Open, FileAccess.Read) 'Поток чтения
-        Dim Поток_записи As New FileStream(из_файла, FileMode.Create) 'Поток записи шифра
+        Dim Поток_записи As FileStream
+        Try
+            Поток_записи = New FileStream(из_файла, FileMode.CreateNew) 'Поток записи шифра, не поверх другого файла
+        Catch
+            Поток_чтения.Close()
+            Throw
+        End Try
         '------------------------------------------------------------------------------------------
         Поток_записи.SetLength(0L)
         '------------------------------------------------------------------------------------------
@@ -159,7 +165,13 @@ Public Class Шифрование
         Dim Чтение_файла As Long
         Dim Длина_файла As Long
         Dim Поток_чтения As New FileStream(в_файл, FileMode.Open)
-        Dim Поток_записи As New FileStream(из_файла, FileMode.OpenOrCreate, FileAccess.Write)
+        Dim Поток_записи As FileStream
+        Try
+            Поток_записи = New FileStream(из_файла, FileMode.OpenOrCreate, FileAccess.Write)
+        Catch
+            Поток_чтения.Close()
+            Throw
+        End Try
         Поток_записи.SetLength(0L)
         Буфер_шифрования = New Byte(Размер_буфера) {}
         Чтение_файла = 0L

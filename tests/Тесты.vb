@@ -72,7 +72,7 @@ Public Class Тесты
     End Sub
 
     <Fact>
-    Public Sub Шифровать_этот_файл_без_пароля_и_без_файла_возвращает_сообщение()
+    Public Sub Шифровать_этот_файл_без_пароля_без_файла_и_в_текущей_папке_не_трогает_файл()
         Dim Файл As String = Path.Combine(Новая_папка(), "a.txt")
         File.WriteAllText(Файл, "a")
         Dim Алгоритм As New Шифрование
@@ -81,6 +81,10 @@ Public Class Тесты
         Dim Нет_файла As String = Файл & ".missing"
         Assert.Equal("File '" & Нет_файла & "' does not exist", Алгоритм.Шифровать_этот_файл(Нет_файла))
         Assert.True(File.Exists(Файл))
+        'Запертая копия легла бы на сам файл
+        Directory.SetCurrentDirectory(Path.GetDirectoryName(Файл))
+        Assert.ThrowsAny(Of Exception)(Function() Алгоритм.Шифровать_этот_файл(Файл))
+        Assert.Equal("a", File.ReadAllText(Файл))
     End Sub
 
     <Fact>
