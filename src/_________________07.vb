@@ -78,7 +78,7 @@ Public Class Шифрование
         ' Из полученных in Hashing байтов формируется строка
         Dim Result As New StringBuilder(40)
         For Each B As Byte In Байты
-            Result.Append(Format(Hex(B.ToString), ""))
+            Result.Append(B.ToString("X2"))
         Next
         Return Result.ToString
     End Function
@@ -135,7 +135,7 @@ Public Class Шифрование
                 'Записываем буфер
                 Поток_шифрования.Write(Буфер_шифрования, 0, Чтение_буфера_записи)
 
-                Чтение_файла = CInt(Чтение_файла + Чтение_буфера_записи / Алгоритм.BlockSize * Алгоритм.BlockSize)
+                Чтение_файла = CLng(Чтение_файла + Чтение_буфера_записи / Алгоритм.BlockSize * Алгоритм.BlockSize)
 
             End While
             Поток_шифрования.FlushFinalBlock()
@@ -187,15 +187,15 @@ Public Class Шифрование
                 Array.Clear(Буфер_шифрования, 0, Размер_буфера)
                 Чтение_буфера_записи = Поток_чтения.Read(Буфер_шифрования, 0, Размер_буфера)
                 Поток_шифрования.Write(Буфер_шифрования, 0, Чтение_буфера_записи)
-                Чтение_файла = CInt(Чтение_файла + Чтение_буфера_записи / Алгоритм.BlockSize * Алгоритм.BlockSize)
+                Чтение_файла = CLng(Чтение_файла + Чтение_буфера_записи / Алгоритм.BlockSize * Алгоритм.BlockSize)
             End While
             Поток_чтения.Flush()
-            Поток_чтения.Close()
             Поток_шифрования.FlushFinalBlock()
             Прочитано_успешно = True
         Catch ex As Exception
             Throw New Exception(ex.Message)
         Finally
+            Поток_чтения.Close()
             Поток_записи.Flush()
             Поток_записи.Close()
         End Try
