@@ -1,6 +1,6 @@
 Public Class Form1
     'Куда Расшифровать_этот_файл записывает расшифрованный файл
-    Public Shared Относительный_путь_файла As FileInfo
+    Public Shared Расшифрованный_файл As FileInfo
 
     Private Function Папка_хранилища() As String
         'Хранилище лежит рядом с программой и создаётся при отсутствии
@@ -53,7 +53,7 @@ Public Class Form1
     Private Sub Button3_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button3.Click
         Try
             Dim Файл As New FileInfo(ListBox2.SelectedItem)
-            Относительный_путь_файла = New FileInfo(Path.Combine(TextBox1.Text, Файл.Name))
+            Расшифрованный_файл = New FileInfo(Path.Combine(TextBox1.Text, Файл.Name))
             Шифр().Расшифровать_этот_файл(Файл.FullName)
         Catch ex As Exception
             MsgBox(ex.Message)

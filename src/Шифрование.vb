@@ -21,15 +21,15 @@ Public Class Шифрование
     Public Sub New()
     End Sub
 
-    Public Sub Инициализация(ByVal Пассворд As String)
+    Public Sub Инициализация(ByVal Пароль As String)
         'Инициализация алгоритма в ключ и вектор
         Алгоритм = New RijndaelManaged
-        Dim Хешированный_пароль As New MD5CryptoServiceProvider
+        Dim Алгоритм_MD5 As New MD5CryptoServiceProvider
         Dim Вектор_инициализации As String
-        Dim Хеш() As Byte = Хешированный_пароль.ComputeHash(Преобразование_строки_в_байты(Пассворд))
+        Dim Хеш() As Byte = Алгоритм_MD5.ComputeHash(Преобразование_строки_в_байты(Пароль))
 
-        Dim Хешируеование_пароля As New PasswordDeriveBytes(Пассворд, Хеш)
-        Ключ = Хешируеование_пароля.GetBytes(32)
+        Dim Хеширование_пароля As New PasswordDeriveBytes(Пароль, Хеш)
+        Ключ = Хеширование_пароля.GetBytes(32)
         Вектор_инициализации = Преобразование_байт_в_строку(Ключ)
         Вектор = System.Text.Encoding.ASCII.GetBytes(Вектор_инициализации.Substring(0, 16))
 
@@ -52,8 +52,8 @@ Public Class Шифрование
             Return "File '" & Имя_файла & "' does not exist"
         End If
         Dim Fi As New IO.FileInfo(Имя_файла)
-        Dim Расширение_файла As String = Fi.Name
-        If Шифрование_файла(Имя_файла, Расширение_файла) = True Then 'Вызов процедуры шифрования и передача параметров
+        Dim Файл_назначения As String = Fi.Name
+        If Шифрование_файла(Имя_файла, Файл_назначения) = True Then 'Вызов процедуры шифрования и передача параметров
             Return ""
         End If
     End Function
@@ -61,8 +61,8 @@ Public Class Шифрование
     Public Function Расшифровать_этот_файл(ByVal Имя_файла As String) As String
 
         Форма = New Form1
-        Dim Расширение_файла As String = Form1.Относительный_путь_файла.FullName
-        If Расшифровка_файла(Имя_файла, Расширение_файла) = True Then 'Вызов процедуры дешифрования
+        Dim Файл_назначения As String = Form1.Расшифрованный_файл.FullName
+        If Расшифровка_файла(Имя_файла, Файл_назначения) = True Then 'Вызов процедуры дешифрования
             Return ""
         End If
     End Function
@@ -75,7 +75,7 @@ Public Class Шифрование
     End Function
 
     Friend Function Преобразование_байт_и_добавление_к_результирующей_строке(ByVal Байты() As Byte) As String
-        ' Из полученных in Hashing байтов формируется строка
+        ' Из полученных при хешировании байтов формируется строка
         Dim Result As New StringBuilder(40)
         For Each B As Byte In Байты
             Result.Append(B.ToString("X2"))
@@ -93,19 +93,19 @@ Public Class Шифрование
         Return Convert.ToBase64String(Байты, 0, (Байты.Length))
     End Function
 
-    Public Function Шифрование_файла(ByVal в_файл As String, ByVal из_файла As String) As Boolean
+    Public Function Шифрование_файла(ByVal Исходный_файл As String, ByVal Файл_назначения As String) As Boolean
 
-        Файл = New FileInfo(в_файл)
+        Файл = New FileInfo(Исходный_файл)
         Файл.Attributes = FileAttributes.Normal
         'Устанавливается в открытом атрибута заголовка
         Const Размер_буфера As Integer = 4096
         Dim Буфер_шифрования() As Byte 'Буфер для шифрования
         Dim Чтение_файла As Long
         Dim Длина_файла As Long
-        Dim Поток_чтения As New FileStream(в_файл, FileMode.Open, FileAccess.Read) 'Поток чтения
+        Dim Поток_чтения As New FileStream(Исходный_файл, FileMode.Open, FileAccess.Read) 'Поток чтения
         Dim Поток_записи As FileStream
         Try
-            Поток_записи = New FileStream(из_файла, FileMode.CreateNew) 'Поток записи шифра, не поверх другого файла
+            Поток_записи = New FileStream(Файл_назначения, FileMode.CreateNew) 'Поток записи шифра, не поверх другого файла
         Catch
             Поток_чтения.Close()
             Throw
@@ -149,7 +149,7 @@ Public Class Шифрование
         End Try
         '------------------------------------------------------------------------------------------
         If Прочитано_успешно = True Then
-            System.IO.File.Delete(в_файл)
+            System.IO.File.Delete(Исходный_файл)
             Return True
         Else
             Return False
@@ -157,17 +157,17 @@ Public Class Шифрование
 
     End Function
 
-    Public Function Расшифровка_файла(ByVal в_файл As String, ByVal из_файла As String) As Boolean
-        Файл = New FileInfo(в_файл) 'Получаем информацию о файле который мы будем шифровать
+    Public Function Расшифровка_файла(ByVal Исходный_файл As String, ByVal Файл_назначения As String) As Boolean
+        Файл = New FileInfo(Исходный_файл) 'Получаем информацию о файле который мы будем расшифровывать
         Файл.Attributes = FileAttributes.Normal
         Const Размер_буфера As Integer = 4096
         Dim Буфер_шифрования() As Byte
         Dim Чтение_файла As Long
         Dim Длина_файла As Long
-        Dim Поток_чтения As New FileStream(в_файл, FileMode.Open)
+        Dim Поток_чтения As New FileStream(Исходный_файл, FileMode.Open)
         Dim Поток_записи As FileStream
         Try
-            Поток_записи = New FileStream(из_файла, FileMode.OpenOrCreate, FileAccess.Write)
+            Поток_записи = New FileStream(Файл_назначения, FileMode.OpenOrCreate, FileAccess.Write)
         Catch
             Поток_чтения.Close()
             Throw
@@ -200,7 +200,7 @@ Public Class Шифрование
             Поток_записи.Close()
         End Try
         If Прочитано_успешно = True Then
-            System.IO.File.Delete(в_файл)
+            System.IO.File.Delete(Исходный_файл)
             Return True
         Else
             Return False

@@ -96,7 +96,7 @@ Public Class Тесты
         Алгоритм.Инициализация("secret")
         Assert.Equal("", Алгоритм.Шифровать_этот_файл(Файл))
         Dim Запертый As String = Path.GetFullPath("a.txt")
-        Form1.Относительный_путь_файла = New FileInfo(Файл)
+        Form1.Расшифрованный_файл = New FileInfo(Файл)
         Алгоритм.Инициализация("wrong")
         Assert.Throws(Of Exception)(Function() Алгоритм.Расшифровать_этот_файл(Запертый))
         Assert.True(File.Exists(Запертый))
